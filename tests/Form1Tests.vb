@@ -46,8 +46,8 @@ Public Class Form1Tests
             Dim report As String = Run(form, "CheckSuspiciousProcesses")
             Run(form, "HighlightSuspiciousProcesses", report)
             Dim box As RichTextBox = form.Controls("textBoxResults")
-            For Each proc In procs
-                Dim line As String = $"⚠️ Suspicious Process Detected: {proc.ProcessName} (PID: {proc.Id})"
+            For i = 0 To names.Length - 1
+                Dim line As String = $"⚠️ Suspicious Process Detected: {names(i)} (PID: {procs(i).Id})"
                 Assert.Contains(line, report)
                 box.Select(box.Text.IndexOf(line), line.Length)
                 Assert.Equal(Color.Red, box.SelectionColor)
