@@ -2,7 +2,7 @@
  * Form1_Load calls SetWindowTheme(handle, "", "") to turn off visual styles on the
  * progress bar. Mono draws no visual styles, so there is nothing to turn off: it does
  * nothing and returns 0 (S_OK).
- * Built by the README's commands into libuxtheme.so beside SecurityScanner.exe. */
+ * The README's commands build it into stubs/libuxtheme.so and put stubs/ on LD_LIBRARY_PATH. */
 int SetWindowTheme(void *hwnd, const void *appName, const void *idList)
 {
     (void)hwnd;

@@ -11,6 +11,10 @@ Public Class Form1Tests
         Return form
     End Function
 
+    Private Shared Function NewTempFolder() As String
+        Return IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+    End Function
+
     Private Shared Function Listen(port As Integer) As Net.Sockets.TcpListener
         Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port)
         listener.Start()
@@ -34,7 +38,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SuspiciousProcessesAreReportedAndHighlightedInRed()
-        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        Dim folder As String = NewTempFolder()
         Dim names() As String = {"njrat_client", "XWorm-agent"}
         Dim procs As New List(Of Process)
         For Each name In names
@@ -78,7 +82,7 @@ Public Class Form1Tests
         Dim before As String = Environment.CurrentDirectory
         ' Mono names no System folder, so the hosts file is "drivers\etc\hosts" in the
         ' working directory: on Linux the backslashes are part of the file name.
-        Environment.CurrentDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        Environment.CurrentDirectory = NewTempFolder()
         Try
             Assert.Equal("❌ Hosts file not found!", Run(form, "CheckHostsFile"))
 
