@@ -143,14 +143,16 @@ Public Class Form1
         startInfo.UseShellExecute = False
         startInfo.CreateNoWindow = True
 
-        netstatOutput = Process.Start(startInfo).StandardOutput.ReadToEnd()
+        Using proc = Process.Start(startInfo)
+            netstatOutput = proc.StandardOutput.ReadToEnd()
+        End Using
 
         ' Check netstat output for suspicious ports
         Dim sb As New Text.StringBuilder()
 
         For Each port As Integer In dangerousPorts
-            ' Simple string check: Look for ":PORT" in netstat lines
-            If netstatOutput.Contains(":" & port.ToString()) Then
+            ' Look for ":PORT" followed by the column's white space, so 44445 is not 4444
+            If Regex.IsMatch(netstatOutput, ":" & port.ToString() & "\s") Then
                 sb.AppendLine($"⚠️ Suspicious Port Active: {port}  (Possible RAT/Backdoor!)")
             End If
         Next

@@ -65,14 +65,18 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub DangerousPortsAreReported()
-        Dim listeners() = {Listen(4444), Listen(1337)}
+        Dim listeners As New List(Of Net.Sockets.TcpListener) From {Listen(44445), Listen(1337)}
         Try
-            Dim report As String = Run(NewForm(), "CheckDangerousPorts")
+            Dim form As Form1 = NewForm()
+            ' 44445 begins with 4444 but is another port.
+            Assert.DoesNotContain("Suspicious Port Active: 4444", Run(form, "CheckDangerousPorts"))
+            listeners.Add(Listen(4444))
+            Dim report As String = Run(form, "CheckDangerousPorts")
             Assert.Contains("⚠️ Suspicious Port Active: 4444", report)
             Assert.Contains("⚠️ Suspicious Port Active: 1337", report)
             Assert.DoesNotContain("No dangerous ports detected", report)
         Finally
-            Array.ForEach(listeners, Sub(l) l.Stop())
+            listeners.ForEach(Sub(l) l.Stop())
         End Try
     End Sub
 
