@@ -68,8 +68,7 @@ Public Class Form1
 
         Using proc = Process.Start(startInfo)
             ' ReadToEnd returns only once netstat closes its output.
-            Dim output As String = proc.StandardOutput.ReadToEnd()
-            Return output
+            Return proc.StandardOutput.ReadToEnd()
         End Using
     End Function
     ' Checks for suspicious processes
