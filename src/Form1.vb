@@ -313,7 +313,7 @@ Public Class Form1
             report.AppendLine(netstatOutput)
             textBoxResults.AppendText(netstatOutput & vbCrLf)
 
-            ' Step 8: New - Deep Connection Analysis
+            ' Step 8: Deep Connection Analysis
             report.AppendLine(vbCrLf & "[ Detailed IP / PID / Program Mapping ]")
             Dim analysisResult As String = AnalyzeConnections()
             report.AppendLine(analysisResult)
