@@ -151,7 +151,7 @@ Public Class Form1
 
         For Each port As Integer In dangerousPorts
             ' Look for ":PORT" followed by the column's white space, so 44445 is not 4444
-            If Regex.IsMatch(netstatOutput, ":" & port.ToString() & "\s") Then
+            If Regex.IsMatch(netstatOutput, ":" & port & "\s") Then
                 sb.AppendLine($"⚠️ Suspicious Port Active: {port}  (Possible RAT/Backdoor!)")
             End If
         Next
